@@ -190,7 +190,7 @@ Public Class Form1
 
             For Each currentfile As String In My.Computer.FileSystem.GetFiles(CamPath, FileIO.SearchOption.SearchAllSubDirectories, allowedextensions)
 
-                lastslash = InStrRev(currentfile, "\", , CompareMethod.Text)
+                lastslash = InStrRev(currentfile, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
                 filename = LCase(Mid(currentfile, lastslash + 1))
                 ' This total runs across all cards and decides whether the viewer is launched at
                 ' the end.
@@ -337,7 +337,7 @@ validext:
             Else
                 Dim allprocesses() As Process = Nothing
                 If AppPath.Length > 0 Then
-                    Dim a As Integer = InStrRev(My.Settings.thumbprogram, "\", , CompareMethod.Text)
+                    Dim a As Integer = InStrRev(My.Settings.thumbprogram, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
                     ' The process name is the file name without its folder or ".exe", e.g.
                     ' "C:\Tools\Viewer.exe" gives "Viewer".
                     Dim configtomatch As String = Mid(My.Settings.thumbprogram, a + 1) 'just the executable name without the path
