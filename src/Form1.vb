@@ -106,10 +106,11 @@ Public Class Form1
 
         Dim allprocesses() As Process
         ' Each card insertion starts a new process, so a second PhotoWizz instance quits and
-        ' leaves the running one to do the work.
+        ' leaves the running one to do the work. End quits at once: after Application.Exit here,
+        ' Mono still raises Shown, whose dialogs kept the second instance open.
         allprocesses = Process.GetProcessesByName("PhotoWizz")
         If allprocesses.Length > 1 Then
-            Application.Exit()
+            End
         End If
 
     End Sub
