@@ -10,6 +10,7 @@ Public Class config
         TextBox2.Text = My.Settings.thumbprogram
         TextBox3.Text = My.Settings.thumbprogramArgs
 
+        ' Adding a ticked item raises ItemCheck, which writes to the collection, so it is read by index.
         For i As Integer = 0 To My.Settings.filetypes.Count - 1
             Dim currentitem = My.Settings.filetypes(i).Split("^")
             CheckedListBox1.Items.Add(currentitem(1) & " (" & currentitem(0) & ")", CBool(currentitem(2)))
