@@ -12,7 +12,7 @@ Public Class Form1
     Private Delegate Function CopyProgressRoutine(ByVal totalFileSize As Long, ByVal totalBytesTransferred As Long, ByVal streamSize As Long, ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer, ByVal dwCallbackReason As Integer, ByVal hSourceFile As Integer, ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
 
     Private Declare Auto Function CopyFileEx Lib "kernel32.dll" Alias "CopyFileEx" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal lpProgressRoutine As CopyProgressRoutine, ByVal lpData As Integer, ByVal lpBool As Integer, ByVal dwCopyFlags As Integer) As Integer
-    Private Declare Function MoveFileWithProgress Lib "kernel32.dll" Alias "MoveFileWithProgressA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal lpProgressRoutine As CopyProgressRoutine, ByVal lpData As Integer, ByVal dwFlags As Long) As Long
+    Private Declare Function MoveFileWithProgress Lib "kernel32.dll" Alias "MoveFileWithProgressA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal lpProgressRoutine As CopyProgressRoutine, ByVal lpData As Integer, ByVal dwFlags As Integer) As Integer
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         If reinstateHandlers Then
@@ -60,11 +60,12 @@ Public Class Form1
             If d.DriveType = IO.DriveType.Removable Then
                 If d.IsReady Then
                     If d.VolumeLabel = "" Or d.VolumeLabel Is Nothing Then
-                        ' Empty input, including Cancel, prompts again. The only way out of the
-                        ' loop is a label the drive accepts.
+                        ' Empty input, including Cancel, leaves the drive without a label; otherwise
+                        ' the prompt repeats until the drive accepts the label.
                         Do
                             newvolname = InputBox("PhotoWizz uses removable device volume labels to identify if they should be excluded. The removable device currently associated with drive letter " + d.Name + " has no volume label." + vbCrLf + "Enter unique volume label: (ie USB_WORK) ", d.Name + " No Volume Label...")
                             If newvolname = "" Then
+                                Exit Do
                             Else
                                 Try
                                     ' Setting the label throws on an invalid label, which is
@@ -121,8 +122,8 @@ Public Class Form1
     ''' </summary>
     Private Function CopyProgress(ByVal totalFileSize As Long, ByVal totalBytesTransferred As Long, ByVal streamSize As Long, ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer, ByVal dwCallbackReason As Integer, ByVal hSourceFile As Integer, ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
         ' The percentage is bytes done over file size, e.g. 3,000,000 of 12,000,000 bytes shows
-        ' 25%.
-        RichTextBox2.Text = CInt(totalBytesTransferred / totalFileSize * 100) & "%" & "   Moving " & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & myfile
+        ' 25%; an empty file shows 0%.
+        RichTextBox2.Text = CInt(totalBytesTransferred / Math.Max(totalFileSize, 1) * 100) & "%" & "   Moving " & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & myfile
         Application.DoEvents()
     End Function
     Private Sub docopy(ByVal CamPath As String)
@@ -146,13 +147,16 @@ Public Class Form1
         Next
 
         ' The arrays were sized for every file type and are trimmed here to the enabled ones. With
-        ' none enabled, ReDim to -1 leaves them empty.
+        ' none enabled, ReDim to -1 leaves them empty, and no file is counted, as an empty
+        ' pattern list would match every file.
         ReDim Preserve allowedextensions(arrcnt - 1)
         ReDim Preserve extensions(arrcnt - 1)
 
-        For Each scanpath As String In My.Computer.FileSystem.GetFiles(CamPath, FileIO.SearchOption.SearchAllSubDirectories, allowedextensions)
-            filecount += 1
-        Next scanpath
+        If arrcnt > 0 Then
+            For Each scanpath As String In My.Computer.FileSystem.GetFiles(CamPath, FileIO.SearchOption.SearchAllSubDirectories, allowedextensions)
+                filecount += 1
+            Next scanpath
+        End If
         If filecount = 0 Then
             RichTextBox3.Text = "No files found on " & CamPath
             Application.DoEvents()
@@ -208,9 +212,9 @@ Public Class Form1
 
                 arrcnt = 0
                 For Each ext In allowedextensions
-                    ' The file extension was uppercased, so a configured extension only finds its
-                    ' label if it is stored in upper case; otherwise "[Unknown]" is shown.
-                    If (ext.Replace("*", "")) = path Then
+                    ' Both extensions are compared in upper case, so "jpg" and "JPG" find the same
+                    ' label; an extension with none shows "[Unknown]".
+                    If (ext.Replace("*", "")).ToUpper = path Then
                         ' arrcnt indexes extensions in step with allowedextensions, so both arrays
                         ' must keep the same order.
                         myfile = "[" + extensions(arrcnt) + "]"
@@ -224,24 +228,27 @@ validext:
                 ' The delegate must stay referenced until the native call returns, because the
                 ' callback fires during that call.
                 Dim prog As CopyProgressRoutine = AddressOf CopyProgress
+                Dim transferred As Integer
                 Me.BringToFront()
                 If copyNOTmove Then
                     ' Subfolders are flattened and names lowercased, so two files with the same
-                    ' name in different card folders land on the same destination path.
+                    ' name in different card folders land on the same destination path, and the
+                    ' second is not transferred.
                     Dim newfile As String = (My.Settings.destination + "\") & filename
                     ' Flags 3 are COPY_FILE_FAIL_IF_EXISTS plus COPY_FILE_RESTARTABLE, so in copy
                     ' mode a file already at the destination is not overwritten.
-                    CopyFileEx(currentfile, newfile, prog, 0, 0, 3)
+                    transferred = CopyFileEx(currentfile, newfile, prog, 0, 0, 3)
                 Else
                     Dim newfile As String = (My.Settings.destination + "\") & filename
-                    ' Flags 3 are MOVEFILE_REPLACE_EXISTING plus MOVEFILE_COPY_ALLOWED, so in move
-                    ' mode an existing destination file is replaced, and the move can cross from
-                    ' the card to another volume.
-                    MoveFileWithProgress(currentfile, newfile, prog, 0, 3)
+                    ' Flag 2 is MOVEFILE_COPY_ALLOWED, so the move can cross from the card to
+                    ' another volume; without MOVEFILE_REPLACE_EXISTING a file already at the
+                    ' destination is not replaced and its namesake stays on the card.
+                    transferred = MoveFileWithProgress(currentfile, newfile, prog, 0, 2)
                 End If
 
-                ' The newest entry is placed at the top of the log.
-                RichTextBox1.Text = "Completed file " & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & myfile & vbCrLf & RichTextBox1.Text 'collects data in richtext1 as transfer progresses
+                ' The newest entry is placed at the top of the log; a file that the call did not
+                ' transfer is logged as failed.
+                RichTextBox1.Text = If(transferred = 0, "Failed file ", "Completed file ") & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & myfile & vbCrLf & RichTextBox1.Text 'collects data in richtext1 as transfer progresses
 
                 Application.DoEvents()
             Next currentfile

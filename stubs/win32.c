@@ -22,6 +22,7 @@ typedef int32_t (*progress_routine)(int64_t total, int64_t done, int64_t stream_
 #define COPY_FILE_FAIL_IF_EXISTS 1
 #define MOVEFILE_REPLACE_EXISTING 1
 #define MOVEFILE_COPY_ALLOWED 2
+#define CALLBACK_STREAM_SWITCH 1
 #define VK_CONTROL 0x11
 #define SW_RESTORE 9
 
@@ -53,6 +54,9 @@ static int copy_file(const char *from, const char *to, int fail_if_exists,
     fseek(in, 0, SEEK_END);
     total = ftell(in);
     rewind(in);
+    /* As on Windows, the routine hears of the stream before any of it is copied. */
+    if (progress)
+        progress(total, 0, total, 0, 1, CALLBACK_STREAM_SWITCH, 0, 0, data);
     while ((n = fread(buffer, 1, sizeof buffer, in)) > 0) {
         fwrite(buffer, 1, n, out);
         done += n;
@@ -73,8 +77,8 @@ int32_t CopyFileEx(const char *existing, const char *new_name, progress_routine 
     return ok;
 }
 
-int64_t MoveFileWithProgressA(const char *existing, const char *new_name,
-    progress_routine progress, int32_t data, int64_t flags)
+int32_t MoveFileWithProgressA(const char *existing, const char *new_name,
+    progress_routine progress, int32_t data, int32_t flags)
 {
     char *from = unix_path(existing), *to = unix_path(new_name);
     FILE *moved;
@@ -91,8 +95,11 @@ int64_t MoveFileWithProgressA(const char *existing, const char *new_name,
                     progress(size, size, size, size, 1, 0, 0, 0, data);
                 fclose(moved);
             }
-        } else if (errno == EXDEV && (flags & MOVEFILE_COPY_ALLOWED))
-            ok = copy_file(from, to, 0, progress, data) && unlink(from) == 0;
+        } else if (errno == EXDEV && (flags & MOVEFILE_COPY_ALLOWED)) {
+            /* As on Windows, a copy whose original cannot be deleted still succeeds. */
+            if ((ok = copy_file(from, to, 0, progress, data)))
+                unlink(from);
+        }
     }
     free(from);
     free(to);

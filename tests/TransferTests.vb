@@ -44,14 +44,28 @@ Public Class TransferTests
     End Sub
 
     <Fact>
+    Public Sub MoveModeKeepsBothOfTwoSameNamedFiles()
+        File.WriteAllText(Path.Combine(Card, "DCIM", "101CANON", "IMG_0001.JPG"), "again")
+
+        Transfer(False, Card)
+
+        Dim left = Directory.GetFiles(Card, "IMG_0001.JPG", SearchOption.AllDirectories).Single()
+        Assert.Equal({"again", "one"}, {File.ReadAllText(Path.Combine(Destination, "img_0001.jpg")), File.ReadAllText(left)}.OrderBy(Function(t) t))
+        Assert.Single(Form.RichTextBox1.Lines, Function(line) line.StartsWith("Failed file"))
+    End Sub
+
+    <Fact>
     Public Sub CopyModeLeavesTheCardAndKeepsAnExistingFile()
         File.WriteAllText(Path.Combine(Destination, "img_0001.jpg"), "kept")
+        File.Create(Path.Combine(Card, "DCIM", "EMPTY.JPG")).Dispose()
 
         Transfer(True, Card)
 
         Assert.Equal("kept", File.ReadAllText(Path.Combine(Destination, "img_0001.jpg")))
+        Assert.Contains(Form.RichTextBox1.Lines, Function(line) line.StartsWith("Failed file") AndAlso line.Contains("img_0001.jpg"))
         Assert.Equal("two", File.ReadAllText(Path.Combine(Destination, "img_0002.jpg")))
-        Assert.Equal(4, Directory.GetFiles(Card, "*", SearchOption.AllDirectories).Length)
+        Assert.True(File.Exists(Path.Combine(Destination, "empty.jpg")))
+        Assert.Equal(5, Directory.GetFiles(Card, "*", SearchOption.AllDirectories).Length)
     End Sub
 
     <Fact>
@@ -62,6 +76,12 @@ Public Class TransferTests
         Transfer(False, empty)
 
         Assert.Equal("No files found on " & empty, Form.RichTextBox3.Text)
+
+        PhotoWizz.My.MySettings.Default.filetypes = New Specialized.StringCollection From {"JPG^JPEG Image^False"}
+        Transfer(False, Card)
+
+        Assert.Equal("No files found on " & Card, Form.RichTextBox3.Text)
+        Assert.Empty(Directory.GetFiles(Destination))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
