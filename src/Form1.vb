@@ -6,12 +6,12 @@ Public Class Form1
     Public copyNOTmove As Boolean
     Public ExemptDrives As String
 
-    Public countwords, mysize, myfile, filename, lastslash
+    Public countwords, mysize, filelabel, filename, lastslash
     Public masterfilecount As Integer
 
     Private Delegate Function CopyProgressRoutine(ByVal totalFileSize As Long, ByVal totalBytesTransferred As Long, ByVal streamSize As Long, ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer, ByVal dwCallbackReason As Integer, ByVal hSourceFile As Integer, ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
 
-    Private Declare Auto Function CopyFileEx Lib "kernel32.dll" Alias "CopyFileEx" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal lpProgressRoutine As CopyProgressRoutine, ByVal lpData As Integer, ByVal lpBool As Integer, ByVal dwCopyFlags As Integer) As Integer
+    Private Declare Auto Function CopyFileEx Lib "kernel32.dll" Alias "CopyFileEx" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal lpProgressRoutine As CopyProgressRoutine, ByVal lpData As Integer, ByVal pbCancel As Integer, ByVal dwCopyFlags As Integer) As Integer
     Private Declare Function MoveFileWithProgress Lib "kernel32.dll" Alias "MoveFileWithProgressA" (ByVal lpExistingFileName As String, ByVal lpNewFileName As String, ByVal lpProgressRoutine As CopyProgressRoutine, ByVal lpData As Integer, ByVal dwFlags As Integer) As Integer
 
     Private Sub Form1_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -51,9 +51,9 @@ Public Class Form1
         'this routine checks for new volume names and if I find them I don't start copying but open the configuration dialog to allow the new volume to be added to the excluded list of drives.
 
         Dim newvolname As String
-        Dim validitycount As Boolean
+        Dim labeladded As Boolean
 
-        validitycount = False
+        labeladded = False
 
         alldrives = IO.DriveInfo.GetDrives()
         For Each d In alldrives
@@ -71,7 +71,7 @@ Public Class Form1
                                     ' Setting the label throws on an invalid label, which is
                                     ' caught below and prompts again.
                                     d.VolumeLabel = Trim(newvolname)
-                                    validitycount = True
+                                    labeladded = True
                                     Exit Do
                                 Catch
                                     MsgBox("Invalid or Duplicate Volume Label, try another.", MsgBoxStyle.Information, "Error...")
@@ -85,7 +85,7 @@ Public Class Form1
         Next d
         ' After any label is added, the exclusion dialog opens instead of the transfer. Timer1 is
         ' not started, so no files move on this run.
-        If validitycount Then
+        If labeladded Then
             MsgBox("As you have added new volume label/s the 'Exclude Drive' Dialog will open when you press OK to enable you to add the removable drive/s to the 'Excluded drives' list, if required." + vbCrLf + vbCrLf + "This is precautionary to prevent all the images on the new volume being moved (the default action) from your removable disk to the destinaion.", MsgBoxStyle.Information, "New Volume Label Added...")
             config.ShowDialog()
             config.Dispose()
@@ -123,15 +123,15 @@ Public Class Form1
     Private Function CopyProgress(ByVal totalFileSize As Long, ByVal totalBytesTransferred As Long, ByVal streamSize As Long, ByVal streamBytesTransferred As Long, ByVal dwStreamNumber As Integer, ByVal dwCallbackReason As Integer, ByVal hSourceFile As Integer, ByVal hDestinationFile As Integer, ByVal lpData As Integer) As Integer
         ' The percentage is bytes done over file size, e.g. 3,000,000 of 12,000,000 bytes shows
         ' 25%; an empty file shows 0%.
-        RichTextBox2.Text = CInt(totalBytesTransferred / Math.Max(totalFileSize, 1) * 100) & "%" & "   Moving " & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & myfile
+        RichTextBox2.Text = CInt(totalBytesTransferred / Math.Max(totalFileSize, 1) * 100) & "%" & "   Moving " & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & filelabel
         Application.DoEvents()
     End Function
     Private Sub docopy(ByVal CamPath As String)
         Dim filecount = 0
         Dim allowedextensions(My.Settings.filetypes.Count - 1) As String
-        Dim extensions(My.Settings.filetypes.Count - 1) As String
+        Dim labels(My.Settings.filetypes.Count - 1) As String
         Dim arrcnt As Integer = 0
-        Dim path, ext As String
+        Dim fileext, ext As String
 
         Me.BringToFront()
 
@@ -141,7 +141,7 @@ Public Class Form1
             Dim currentitem = (mysetting.Split("^"))
             If currentitem(2) = True Then
                 allowedextensions(arrcnt) = ("*." & currentitem(0))
-                extensions(arrcnt) = currentitem(1)
+                labels(arrcnt) = currentitem(1)
                 arrcnt += 1
             End If
         Next
@@ -150,7 +150,7 @@ Public Class Form1
         ' none enabled, ReDim to -1 leaves them empty, and no file is counted, as an empty
         ' pattern list would match every file.
         ReDim Preserve allowedextensions(arrcnt - 1)
-        ReDim Preserve extensions(arrcnt - 1)
+        ReDim Preserve labels(arrcnt - 1)
 
         If arrcnt > 0 Then
             For Each scanpath As String In My.Computer.FileSystem.GetFiles(CamPath, FileIO.SearchOption.SearchAllSubDirectories, allowedextensions)
@@ -208,21 +208,21 @@ Public Class Form1
                 ' Size is shown in MB to one decimal place, e.g. 5,767,168 bytes gives 5.5 MB.
                 mysize = Math.Round(myfileinfo.Length / 1024 / 1024, 1) & " MB" 'this may be moved to after the transfer is complete
 
-                path = System.IO.Path.GetExtension(currentfile).ToUpper
+                fileext = System.IO.Path.GetExtension(currentfile).ToUpper
 
                 arrcnt = 0
                 For Each ext In allowedextensions
                     ' Both extensions are compared in upper case, so "jpg" and "JPG" find the same
                     ' label; an extension with none shows "[Unknown]".
-                    If (ext.Replace("*", "")).ToUpper = path Then
-                        ' arrcnt indexes extensions in step with allowedextensions, so both arrays
+                    If (ext.Replace("*", "")).ToUpper = fileext Then
+                        ' arrcnt indexes labels in step with allowedextensions, so both arrays
                         ' must keep the same order.
-                        myfile = "[" + extensions(arrcnt) + "]"
+                        filelabel = "[" + labels(arrcnt) + "]"
                         GoTo validext
                     End If
                     arrcnt += 1
                 Next
-                myfile = "[Unknown]"
+                filelabel = "[Unknown]"
 validext:
 
                 ' The delegate must stay referenced until the native call returns, because the
@@ -248,7 +248,7 @@ validext:
 
                 ' The newest entry is placed at the top of the log; a file that the call did not
                 ' transfer is logged as failed.
-                RichTextBox1.Text = If(transferred = 0, "Failed file ", "Completed file ") & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & myfile & vbCrLf & RichTextBox1.Text 'collects data in richtext1 as transfer progresses
+                RichTextBox1.Text = If(transferred = 0, "Failed file ", "Completed file ") & countwords & vbTab & mysize & vbTab & vbTab & filename & vbTab & filelabel & vbCrLf & RichTextBox1.Text 'collects data in richtext1 as transfer progresses
 
                 Application.DoEvents()
             Next currentfile
@@ -345,10 +345,10 @@ validext:
             Else
                 Dim allprocesses() As Process = Nothing
                 If AppPath.Length > 0 Then
-                    Dim a As Integer = InStrRev(My.Settings.thumbprogram, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
+                    Dim slashpos As Integer = InStrRev(My.Settings.thumbprogram, IO.Path.DirectorySeparatorChar, , CompareMethod.Text)
                     ' The process name is the file name without its folder or ".exe", e.g.
                     ' "C:\Tools\Viewer.exe" gives "Viewer".
-                    Dim configtomatch As String = Mid(My.Settings.thumbprogram, a + 1) 'just the executable name without the path
+                    Dim configtomatch As String = Mid(My.Settings.thumbprogram, slashpos + 1) 'just the executable name without the path
                     configtomatch = configtomatch.Replace(".exe", "")
                     allprocesses = Process.GetProcessesByName(configtomatch)
                 End If
