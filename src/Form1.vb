@@ -138,9 +138,9 @@ Public Class Form1
         For Each mysetting As String In My.Settings.filetypes
             ' Each setting is "ext^label^flag", e.g. "jpg^JPEG^True" gives the pattern "*.jpg" and
             ' the label "JPEG". Only entries whose third field is True are used.
-            Dim currentitem = (mysetting.Split("^"))
+            Dim currentitem = mysetting.Split("^")
             If currentitem(2) = True Then
-                allowedextensions(arrcnt) = ("*." & currentitem(0))
+                allowedextensions(arrcnt) = "*." & currentitem(0)
                 labels(arrcnt) = currentitem(1)
                 arrcnt += 1
             End If
@@ -214,7 +214,7 @@ Public Class Form1
                 For Each ext In allowedextensions
                     ' Both extensions are compared in upper case, so "jpg" and "JPG" find the same
                     ' label; an extension with none shows "[Unknown]".
-                    If (ext.Replace("*", "")).ToUpper = fileext Then
+                    If ext.Replace("*", "").ToUpper = fileext Then
                         ' arrcnt indexes labels in step with allowedextensions, so both arrays
                         ' must keep the same order.
                         filelabel = "[" + labels(arrcnt) + "]"
@@ -234,12 +234,12 @@ validext:
                     ' Subfolders are flattened and names lowercased, so two files with the same
                     ' name in different card folders land on the same destination path, and the
                     ' second is not transferred.
-                    Dim newfile As String = (My.Settings.destination + "\") & filename
+                    Dim newfile As String = My.Settings.destination + "\" & filename
                     ' Flags 3 are COPY_FILE_FAIL_IF_EXISTS plus COPY_FILE_RESTARTABLE, so in copy
                     ' mode a file already at the destination is not overwritten.
                     transferred = CopyFileEx(currentfile, newfile, prog, 0, 0, 3)
                 Else
-                    Dim newfile As String = (My.Settings.destination + "\") & filename
+                    Dim newfile As String = My.Settings.destination + "\" & filename
                     ' Flag 2 is MOVEFILE_COPY_ALLOWED, so the move can cross from the card to
                     ' another volume; without MOVEFILE_REPLACE_EXISTING a file already at the
                     ' destination is not replaced and its namesake stays on the card.
@@ -374,14 +374,12 @@ validext:
                     End If
                 Else
                     Dim foundWindowHandle As Integer
-                    Dim thisprocessPID
 
                     foundWindowHandle = allprocesses(0).MainWindowHandle
                     If IsIconic(foundWindowHandle) Then
                         ShowWindow(foundWindowHandle, SW_RESTORE)
                     Else
-                        thisprocessPID = allprocesses(0).Id
-                        AppActivate(thisprocessPID) 'note that the child form openfiledialog does not gain focus by this
+                        AppActivate(allprocesses(0).Id) 'note that the child form openfiledialog does not gain focus by this
                     End If
 
                 End If
